@@ -32,7 +32,7 @@ Partial Class Form1
         Me.TxtCosa = New System.Windows.Forms.TextBox()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Panel2 = New System.Windows.Forms.Panel()
-        Me.WebBrowser1 = New System.Windows.Forms.WebBrowser()
+        Me.WebBrowser1 = New WebBrowser()
         Me.Panel3 = New System.Windows.Forms.Panel()
         Me.ListView1 = New System.Windows.Forms.ListView()
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -246,7 +246,7 @@ Partial Class Form1
     Friend WithEvents TxtCosa As Windows.Forms.TextBox
     Friend WithEvents Label1 As Windows.Forms.Label
     Friend WithEvents Panel2 As Windows.Forms.Panel
-    Friend WithEvents WebBrowser1 As Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowser1 As WebBrowser
     Friend WithEvents Panel3 As Windows.Forms.Panel
     Friend WithEvents ListView1 As Windows.Forms.ListView
     Friend WithEvents ColumnHeader1 As Windows.Forms.ColumnHeader

@@ -55,6 +55,7 @@ Public Class Form1
         TastoCerca.Enabled = False
         tastoInterrompi.Visible = True
         m_InterrompiRicerca = False
+        PageIndex = 1
         If TxtCosa.Text.Length > 0 And TxtDove.Text.Length > 0 Then
             ListView1.Items.Clear()
             m_OutputFile = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "ListaNominativi_" & TxtCosa.Text & "_" & TxtDove.Text & ".txt")
