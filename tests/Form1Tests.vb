@@ -120,4 +120,30 @@ Public Class Form1Tests
         End Using
         IO.File.Delete(IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt"))
     End Sub
+
+    <Fact>
+    Public Sub InterrompiSavesTheWorkbookWhenExcelStarts()
+        ' CreateObject finds the Excel stand-in in the program's folder only during this test.
+        Dim excel = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Excel.dll")
+        Dim workbook = IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.xls")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/Excel/bin/Debug/net48/Excel.dll"), excel, True)
+        Try
+            Using form = ShownForm()
+                Search(form, "idraulici", "Milano")
+                form.tastoInterrompi.PerformClick()
+            End Using
+            Using file = IO.File.OpenRead(workbook)
+                Dim sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(file).GetSheetAt(0)
+                Dim rows = Enumerable.Range(0, sheet.LastRowNum + 1).Select(Function(r) String.Join("|", sheet.GetRow(r).Cells.Select(Function(c) c.StringCellValue))).ToArray()
+                Assert.Equal(6, rows.Length)
+                Assert.Equal("Cosa|Descrizione|Indirizzo|Località|CAP|Telefono|Sito|e-mail", rows(0))
+                Assert.Equal("idraulici|Idraulica Rossi|Via Torino 12|Milano|20123|02 8051234|http://www.idraulicarossi.it/|info@idraulicarossi.it", rows(1))
+                Assert.Equal("idraulici|Galli Riparazioni|Via Novara 150|Milano|20153|02 4527788|http://www.galliriparazioni.it/|galli@galliriparazioni.it", rows(5))
+            End Using
+            Assert.False(IO.File.Exists(IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt")))
+        Finally
+            IO.File.Delete(excel)
+            IO.File.Delete(workbook)
+        End Try
+    End Sub
 End Class
