@@ -2,6 +2,8 @@
 ' which runs in this process on 127.0.0.1 as the HTTP proxy.
 Public Class Form1Tests
     Private Shared ReadOnly Documents As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+    Private Shared ReadOnly TextFile As String = IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt")
+    Private Shared ReadOnly BothPages As String() = {"/ricerca/idraulici/Milano/", "/ricerca/idraulici/Milano/p-2", "/ricerca/idraulici/Milano/p-3"}
 
     Shared Sub New()
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -69,22 +71,21 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub SearchListsBothPagesWithTheSitesMailAndWritesTheTextFile()
-        Dim textFile = IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt")
         Using form = ShownForm()
             Try
-                Assert.Equal({"/ricerca/idraulici/Milano/", "/ricerca/idraulici/Milano/p-2", "/ricerca/idraulici/Milano/p-3"}, Search(form, "idraulici", "Milano"))
+                Assert.Equal(BothPages, Search(form, "idraulici", "Milano"))
                 Dim rows = form.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
                 Assert.Equal({"Idraulica Rossi|Via Torino 12|Milano|20123|02 8051234|http://www.idraulicarossi.it/|info@idraulicarossi.it",
                               "Bianchi Impianti|Corso Buenos Aires 40|Milano|20124|02 2046789|http://www.bianchimpianti.it/|bianchi@bianchimpianti.it",
                               "Verdi Termoidraulica|Viale Monza 88|Milano|20127|02 2614455|http://www.verditermo.it/|",
                               "Idro Service Colombo|Via Padova 3|Milano|20127|02 2891122|http://www.idroservicecolombo.it/|colombo@idroservicecolombo.it",
                               "Galli Riparazioni|Via Novara 150|Milano|20153|02 4527788|http://www.galliriparazioni.it/|galli@galliriparazioni.it"}, rows)
-                Dim lines = IO.File.ReadAllLines(textFile)
+                Dim lines = IO.File.ReadAllLines(TextFile)
                 Assert.Equal(6, lines.Length)
                 Assert.Equal("Nome;Indirizzo;CAP;Localita;Telefono;Sito;Mail", lines(0))
                 Assert.Equal("Verdi Termoidraulica;Viale Monza 88;20127;Milano;02 2614455;http://www.verditermo.it/;", lines(3))
             Finally
-                IO.File.Delete(textFile)
+                IO.File.Delete(TextFile)
             End Try
         End Using
     End Sub
@@ -107,7 +108,7 @@ Public Class Form1Tests
             Assert.True(form.TastoCerca.Enabled)
             Assert.False(form.tastoInterrompi.Visible)
         End Using
-        IO.File.Delete(IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt"))
+        IO.File.Delete(TextFile)
     End Sub
 
     <Fact>
@@ -115,10 +116,10 @@ Public Class Form1Tests
         Using form = ShownForm()
             Search(form, "idraulici", "Milano")
             form.tastoInterrompi.PerformClick()
-            Assert.Equal({"/ricerca/idraulici/Milano/", "/ricerca/idraulici/Milano/p-2", "/ricerca/idraulici/Milano/p-3"}, Search(form, "idraulici", "Milano"))
+            Assert.Equal(BothPages, Search(form, "idraulici", "Milano"))
             Assert.Equal(5, form.ListView1.Items.Count)
         End Using
-        IO.File.Delete(IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt"))
+        IO.File.Delete(TextFile)
     End Sub
 
     <Fact>
@@ -140,7 +141,7 @@ Public Class Form1Tests
                 Assert.Equal("idraulici|Idraulica Rossi|Via Torino 12|Milano|20123|02 8051234|http://www.idraulicarossi.it/|info@idraulicarossi.it", rows(1))
                 Assert.Equal("idraulici|Galli Riparazioni|Via Novara 150|Milano|20153|02 4527788|http://www.galliriparazioni.it/|galli@galliriparazioni.it", rows(5))
             End Using
-            Assert.False(IO.File.Exists(IO.Path.Combine(Documents, "ListaNominativi_idraulici_Milano.txt")))
+            Assert.False(IO.File.Exists(TextFile))
         Finally
             IO.File.Delete(excel)
             IO.File.Delete(workbook)
