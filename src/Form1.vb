@@ -34,7 +34,7 @@ Public Class Form1
         If start > 0 Then
             start = start + StartString.Length
             If endstring <> "" Then
-                fine = InStr(start + 1, text, endstring, CompareMethod.Text)
+                fine = InStr(start, text, endstring, CompareMethod.Text)
             Else
                 ' An empty endstring takes everything up to the end of the text.
                 fine = text.Length + 1
@@ -112,12 +112,16 @@ Public Class Form1
                     Dim Email As String
 
                     ' These fields are searched from pos in this order, each starting where the
-                    ' previous one ended, so their order must follow the page layout.
-                    indirizzo = Find(l_page, "streetAddress", "<", pos, True)
-                    cap = Find(l_page, "postalCode", "<", pos, True)
-                    LocCom = Find(l_page, "addressLocality", "<", pos, True)
-                    telefono = Find(l_page, "elementPhone", "<", pos, True)
-                    Sito = Find(l_page, "sito web"" href=""", """", pos, False)
+                    ' previous one ended, so their order must follow the page layout. The search
+                    ' stops at the next listing's title, so a missing field takes nothing from it.
+                    Dim l_fine As Integer = InStr(pos, l_page, "fn elementTitle"">", CompareMethod.Text)
+                    If l_fine = 0 Then l_fine = l_page.Length + 1
+                    Dim l_scheda As String = Mid(l_page, 1, l_fine - 1)
+                    indirizzo = Find(l_scheda, "streetAddress", "<", pos, True)
+                    cap = Find(l_scheda, "postalCode", "<", pos, True)
+                    LocCom = Find(l_scheda, "addressLocality", "<", pos, True)
+                    telefono = Find(l_scheda, "elementPhone", "<", pos, True)
+                    Sito = Find(l_scheda, "sito web"" href=""", """", pos, False)
                     Email = ""
                     If Sito <> "" Then
                         client.Headers.Add("User-Agent: Other")
@@ -219,7 +223,7 @@ en:
 
     End Sub
 
-    Public Sub ReleaseExternalObject(ByVal ExternalObject As Object)
+    Public Sub ReleaseExternalObject(ByRef ExternalObject As Object)
         Dim lStep As Integer
 
         lStep = 10

@@ -84,8 +84,14 @@ Public Class Form1Tests
                 Assert.Equal(6, lines.Length)
                 Assert.Equal("Nome;Indirizzo;CAP;Localita;Telefono;Sito;Mail", lines(0))
                 Assert.Equal("Verdi Termoidraulica;Viale Monza 88;20127;Milano;02 2614455;http://www.verditermo.it/;", lines(3))
+                ' A listing with no phone and no site takes nothing from the next one, which is listed too.
+                form.tastoInterrompi.PerformClick()
+                Search(form, "ristoranti", "Milano")
+                Assert.Equal({"Osteria del Ponte|Via Larga 7|Milano|20122|||",
+                              "Trattoria Da Mario|Via Solferino 5|Milano|20121|02 6598765|http://www.trattoriadamario.it/|prenota@trattoriadamario.it"}, rows)
             Finally
                 IO.File.Delete(TextFile)
+                IO.File.Delete(IO.Path.Combine(Documents, "ListaNominativi_ristoranti_Milano.txt"))
             End Try
         End Using
     End Sub

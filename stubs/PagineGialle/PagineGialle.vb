@@ -1,7 +1,8 @@
 ' Working replacement for the business directory's web site and the listed businesses' own sites,
 ' which can't be reached here. It listens on http://*:PORT/ (PORT from the first argument) and is
 ' reached as an HTTP proxy (http_proxy=http://127.0.0.1:PORT), so the requested host tells the sites
-' apart. The businesses come from aziende.txt: category;name;street;CAP;locality;phone;site;e-mail.
+' apart. The businesses come from aziende.txt: category;name;street;CAP;locality;phone;site;e-mail;
+' a listing shows no phone or site link where the business has none.
 Module PagineGialle
     Const DirectoryHost As String = "www.paginegialle.it"
     Const ListingsPerPage As Integer = 3
@@ -41,15 +42,16 @@ Module PagineGialle
                                  Skip((pageNumber - 1) * ListingsPerPage).Take(ListingsPerPage)
             page.Append("<div class=""vcard""><h2 class=""fn elementTitle""><a href=""" & b(6) & """>" & b(1) & "</a></h2>" &
                         "<span class=""streetAddress"">" & b(2) & "</span> <span class=""postalCode"">" & b(3) & "</span> " &
-                        "<span class=""addressLocality"">" & b(4) & "</span> <span class=""elementPhone"">" & b(5) & "</span> " &
-                        "<a title=""sito web"" href=""" & b(6) & """>Sito web</a></div>")
+                        "<span class=""addressLocality"">" & b(4) & "</span> " &
+                        If(b(5) = "", "", "<span class=""elementPhone"">" & b(5) & "</span> ") &
+                        If(b(6) = "", "", "<a title=""sito web"" href=""" & b(6) & """>Sito web</a>") & "</div>")
         Next
         Return page.Append("</body></html>").ToString()
     End Function
 
     ' A business's own site: its home page, with a mailto: link where it has an e-mail.
     Function HomePage(ByVal businesses As String()(), ByVal url As Uri) As String
-        Dim b = businesses.FirstOrDefault(Function(x) New Uri(x(6)).Host = url.Host)
+        Dim b = businesses.FirstOrDefault(Function(x) x(6) <> "" AndAlso New Uri(x(6)).Host = url.Host)
         If b Is Nothing Then Return Nothing
         Return "<html><body><h1>" & b(1) & "</h1><p>" & b(2) & ", " & b(3) & " " & b(4) & "</p>" &
             If(b(7) = "", "", "<p>Scriveteci: <a href=""mailto:" & b(7) & """>" & b(7) & "</a></p>") & "</body></html>"
