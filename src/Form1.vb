@@ -205,17 +205,11 @@ en:
         On Error Resume Next
         m_WorkBook.SaveAs(m_OutputFileXLS)
         ReleaseExternalObject(m_Sheet)
-        '2770:
         ReleaseExternalObject(m_SheetS)
-        '2780:
         m_WorkBook.Close(False)
-        '2790:
         ReleaseExternalObject(m_WorkBook)
-        '2800:
         ReleaseExternalObject(m_WorkBooks)
-        '2810:
         m_Excel.quit
-        '2820:
         ReleaseExternalObject(m_Excel)
     End Function
 
@@ -248,18 +242,12 @@ en:
         On Error Resume Next
         m_Excel = CreateObject("excel.application")
         If Not m_Excel Is Nothing Then
-            '930:
             m_Excel.ScreenUpdating = False
             m_WorkBooks = m_Excel.Workbooks
-            '970:
             m_WorkBook = m_WorkBooks.Add
-            '990:
             m_Excel.DisplayAlerts = False
-            '1000:
             m_SheetS = m_WorkBook.Worksheets
-            '1040:
             m_Excel.DisplayAlerts = True
-            '1050:
             m_Sheet = m_SheetS(1)
             If Not m_Sheet Is Nothing Then
                 m_Sheet.cells(1, 1) = "Cosa"
