@@ -218,22 +218,13 @@ en:
     End Sub
 
     Public Sub ReleaseExternalObject(ByRef ExternalObject As Object)
-        Dim lStep As Integer
-
-        lStep = 10
-
         Try
-            lStep = 20
             ' ReleaseComObject returns the remaining reference count, so the loop runs until it
             ' reaches zero.
             While System.Runtime.InteropServices.Marshal.ReleaseComObject(ExternalObject) > 0
             End While
-            lStep = 30
-
         Catch
-            lStep = 40
         Finally
-            lStep = 50
             ExternalObject = Nothing
         End Try
     End Sub
